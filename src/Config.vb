@@ -32,4 +32,11 @@ Module Config
 
     End Function
 
+    ''' <summary>
+    ''' The folder that holds the plug-in's own DLL.
+    ''' </summary>
+    Function GetDLLPath() As String
+        Return IO.Path.GetDirectoryName(Reflection.Assembly.GetExecutingAssembly().Location)
+    End Function
+
 End Module

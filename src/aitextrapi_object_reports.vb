@@ -1336,12 +1336,10 @@ Public Class aitextrapi_object_reports
 
             If (ProcessBookOptions.MatchStyles = True) Then
                 'Styles are taken from the topic itself, not from the published version
-                Dim CheckStyleResult As Boolean
-
-                CheckStyleResult = Styles.FindAndReplaceStyles(False, topicService.GetTopicTextXml(thisTopic.ObjectId), _
+                Styles.FindAndReplaceStyles(False, topicService.GetTopicTextXml(thisTopic.ObjectId), _
                     TopicStyle, ProcessBookOptions.StyleType, ProcessBookOptions.FindStyleID, ProcessBookOptions.MatchStyles, _
                     "", ProcessBookOptions.MatchText, ProcessBookOptions.ExactMatch, ProcessBookOptions.MatchCase, _
-                        thisTopic_MatchingText, thisTopicStyleID)
+                        thisTopic_MatchingStyles, thisTopicStyleID)
 
                 ' Only the paragraph style type compares heading styles. The topic is kept when
                 ' either its print or its help heading style ID equals the chosen style.
