@@ -74,12 +74,13 @@ Module General
         End If
 
 
-        ' Gives the user a chance to set the folder before the check below decides the result.
+        ' Gives the user a chance to set the folder; the folder saved there is read again before
+        ' the check below decides the result.
         If My.Computer.FileSystem.DirectoryExists(strLogFolder) = False Then
             OptionsForm = New dlgOptions
             MsgBox("Please set up program options, including the log folder.", vbCritical, APP_NAME)
             OptionsForm.ShowDialog()
-
+            strLogFolder = My.Settings.LogFileFolderV2
         End If
 
         If strLogFolder = "" Or My.Computer.FileSystem.DirectoryExists(strLogFolder) = False Then
