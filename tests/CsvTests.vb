@@ -5,23 +5,19 @@ Public Class CsvTests
 
     <Fact>
     Public Sub AppendCSVQuotesEveryFieldAndDoublesQuotes()
-        Dim folder = IO.Path.Combine(IO.Path.GetTempPath(), IO.Path.GetRandomFileName())
-        IO.Directory.CreateDirectory(folder)
-        aitextrapi_object_reports.Logs.LogDir = folder
-        aitextrapi_object_reports.Logs.strLogFileName = "/test.log"
-        Dim plugin As New aitextrapi_object_reports.aitextrapi_object_reports(New AitApplicationProxy)
-        Dim file = IO.Path.Combine(folder, "report.csv")
+        Using h As New Harness
+            Dim plugin = h.NewPlugin(New AitApplicationProxy)
+            plugin.SetupCSVFile(h.ReportFile)
+            plugin.AppendCSV("He said ""hi""")
+            plugin.AppendCSV("a,b")
+            plugin.AppendCSV("")
+            plugin.WriteLineToCSVFile()
+            plugin.AppendCSV("")
+            plugin.AppendCSV("x")
+            plugin.WriteLineToCSVFile()
+            Assert.True(plugin.WriteToCSVFile())
 
-        plugin.SetupCSVFile(file)
-        plugin.AppendCSV("He said ""hi""")
-        plugin.AppendCSV("a,b")
-        plugin.AppendCSV("")
-        plugin.WriteLineToCSVFile()
-        plugin.AppendCSV("")
-        plugin.AppendCSV("x")
-        plugin.WriteLineToCSVFile()
-        Assert.True(plugin.WriteToCSVFile())
-
-        Assert.Equal({"""He said """"hi"""""",""a,b"",""""", """"",""x"""}, IO.File.ReadAllLines(file))
+            Assert.Equal({"""He said """"hi"""""",""a,b"",""""", """"",""x"""}, IO.File.ReadAllLines(h.ReportFile))
+        End Using
     End Sub
 End Class

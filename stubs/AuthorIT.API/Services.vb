@@ -128,7 +128,7 @@ Namespace Global.AuthorIT.API.Services
                     New XElement(ns + "From", r.GetAttribute("from")), New XElement(ns + "To", r.GetAttribute("to"))))))
             End If
             If e.HasAttribute("templateLocation") Then item.Add(New XElement(ns + "TemplateLocation", e.GetAttribute("templateLocation")))
-            Return New XElement(ns + "Objects", item).ToString()
+            Return New XElement(ns + "Objects", item).ToString(SaveOptions.DisableFormatting)
         End Function
     End Class
 
