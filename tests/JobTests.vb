@@ -198,4 +198,25 @@ Public Class JobTests
         Assert.Equal(1, Logs.WarningCount)
     End Sub
 
+    <Fact>
+    Public Sub FinishedDialogAndOpenLogFileOpenTheirFilesWithTheDesktopsOpener()
+        ' A stand-in for xdg-open, first on the PATH, writes down what it is asked to open.
+        Dim opened = IO.Path.Combine(h.Folder, "opened.txt")
+        IO.File.WriteAllText(IO.Path.Combine(h.Folder, "xdg-open"), "#!/bin/sh" & vbLf & "echo ""$1"" >> """ & opened & """" & vbLf)
+        Diagnostics.Process.Start("chmod", "+x " & IO.Path.Combine(h.Folder, "xdg-open")).WaitForExit()
+        Environment.SetEnvironmentVariable("PATH", h.Folder & ":" & Environment.GetEnvironmentVariable("PATH"))
+
+        h.Answer(Of frmFinished)(Sub(dialog) dialog.btnOpenReport.PerformClick())
+        Dim finished As New frmFinished With {.ReportFile = h.ReportFile}
+        finished.ShowDialog()
+        ProgressForm.Show()
+        ProgressForm.btnOpenLogFile.PerformClick()
+
+        Dim deadline = Now.AddSeconds(10)
+        Do While (Not IO.File.Exists(opened) OrElse IO.File.ReadAllLines(opened).Length < 2) AndAlso Now < deadline
+            Threading.Thread.Sleep(100)
+        Loop
+        Assert.Equal({h.ReportFile, h.LogFile}, IO.File.ReadAllLines(opened))
+    End Sub
+
 End Class

@@ -2,7 +2,9 @@
 ' not built on Windows. Under Mono, Process.GetCurrentProcess().Modules gives every native module
 ' the main executable's path and names every managed one "[In Memory] name", so the host's
 ' Authorit.exe is never found. Here Modules lists the files mapped into the process, read from
-' /proc/self/maps, where Mono maps each assembly it loads. Start hands on to the real Process.
+' /proc/self/maps, where Mono maps each assembly it loads. Mono's shell execute fails here for URLs
+' and files alike ("Cannot find the specified file", "Access denied"), so Start hands on to the real
+' Process to run the desktop's opener, xdg-open, on them.
 Public Class Process
 
     Public Shared Function GetCurrentProcess() As Process
@@ -26,7 +28,7 @@ Public Class Process
     ''' </summary>
     Public Shared Function Start(fileName As String) As System.Diagnostics.Process
         If Not fileName.Contains("://") Then fileName = fileName.Replace("\", "/")
-        Return System.Diagnostics.Process.Start(fileName)
+        Return System.Diagnostics.Process.Start(New ProcessStartInfo("xdg-open", Chr(34) & fileName & Chr(34)) With {.UseShellExecute = False})
     End Function
 
 End Class
