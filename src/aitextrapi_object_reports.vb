@@ -1318,7 +1318,6 @@ Public Class aitextrapi_object_reports
         Dim Text3 As String = ""
 
         Dim thisTopic_MatchingStyles As Boolean
-        Dim thisTopic_MatchingText As Boolean
 
 
         Logs.WriteLogDebug(10, "        In GetTopicConfiguration")
