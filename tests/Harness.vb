@@ -25,20 +25,16 @@ Public Class Harness
     Private ReadOnly _answers As New Dictionary(Of String, Action(Of Form))
     Private ReadOnly _seen As New HashSet(Of Form)
     Private WithEvents _timer As New Timer With {.Interval = 50}
+    Private Shared _current As Harness
 
     Public Sub New()
         Assert.NotNull(GetType(Authorit.HostForm).Assembly)
         IO.Directory.CreateDirectory(Folder)
         IO.File.Copy(IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "SampleLibrary.xml"), LibraryPath)
-        With Settings
-            .Key = ""
-            .RegisteredEmail = ""
-            .RegisteredCompany = ""
-            .LogFileFolderV2 = Folder
-            .DebugLevel = "1"
-            .DefSaveToFile = ReportFile
-        End With
-        Logs.DEBUG_LEVEL = 1
+        ' A harness whose test failed before its Dispose could be called is stopped, so that its
+        ' timer takes none of this test's windows.
+        _current?.Dispose()
+        _current = Me
         ProgressForm = New frmProgress
         Answer(Of dlgLicence)(Sub(dialog) dialog.Cancel_Button.PerformClick())
         _timer.Start()
@@ -76,9 +72,21 @@ Public Class Harness
         Next
     End Sub
 
-    ''' <summary>The plug-in as the host creates it, with the log set as each report sets it first.</summary>
+    ''' <summary>
+    ''' The plug-in as the host creates it, then the test's settings, set after the plug-in's first
+    ''' load has upgraded and reloaded the saved ones, and the log set as each report sets it first.
+    ''' </summary>
     Public Function NewPlugin(proxy As AitApplicationProxy) As Global.aitextrapi_object_reports.aitextrapi_object_reports
         NewPlugin = New Global.aitextrapi_object_reports.aitextrapi_object_reports(proxy)
+        With Settings
+            .Key = ""
+            .RegisteredEmail = ""
+            .RegisteredCompany = ""
+            .LogFileFolderV2 = Folder
+            .DebugLevel = "1"
+            .DefSaveToFile = ReportFile
+        End With
+        Logs.DEBUG_LEVEL = 1
         Assert.True(General.SetLogFile("aitextrapi_object_reports.log"))
     End Function
 
