@@ -74,7 +74,6 @@ Partial Class frmLocalisedTopicReport
         'btnOK
         '
         Me.btnOK.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
-        Me.btnOK.DialogResult = System.Windows.Forms.DialogResult.OK
         Me.btnOK.Location = New System.Drawing.Point(407, 188)
         Me.btnOK.Margin = New System.Windows.Forms.Padding(4)
         Me.btnOK.MinimumSize = New System.Drawing.Size(100, 28)

@@ -49,11 +49,8 @@ Public Class frmLocalisedTopicReport
             ProgressForm.btnClose.Enabled = False
             ProgressForm.Show()
             ProgressForm.Focus()
-
-        Else
-            ' btnOK has DialogResult OK, so the click has already marked the form to close;
-            ' resetting it to None keeps the dialog open for the user to correct input.
-            Me.DialogResult = Windows.Forms.DialogResult.None
+            ' Set only once the input is valid, so that a refused OK leaves the dialog open.
+            Me.DialogResult = Windows.Forms.DialogResult.OK
         End If
     End Sub
 

@@ -98,10 +98,8 @@ Public Class frmProcessBook
             ProgressForm.btnClose.Enabled = False
             ProgressForm.Show()
             ProgressForm.Focus()
-        Else
-            ' btnOK carries DialogResult.OK from the designer, so resetting it to None keeps the
-            ' dialog open when validation fails.
-            Me.DialogResult = Windows.Forms.DialogResult.None
+            ' Set only once the input is valid, so that a refused OK leaves the dialog open.
+            Me.DialogResult = Windows.Forms.DialogResult.OK
         End If
 
     End Sub

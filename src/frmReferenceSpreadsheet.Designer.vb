@@ -71,7 +71,6 @@ Partial Class frmReferenceSpreadsheet
         'btnOK
         '
         Me.btnOK.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
-        Me.btnOK.DialogResult = System.Windows.Forms.DialogResult.OK
         Me.btnOK.Location = New System.Drawing.Point(305, 139)
         Me.btnOK.MinimumSize = New System.Drawing.Size(75, 23)
         Me.btnOK.Name = "btnOK"

@@ -29,10 +29,8 @@ Public Class frmReferenceSpreadsheet
             ProgressForm.btnClose.Enabled = False
             ProgressForm.Show()
             ProgressForm.Focus()
-        Else
-            ' btnOK has DialogResult OK, so a click would close the dialog; setting None keeps it
-            ' open so the user can correct the input.
-            Me.DialogResult = Windows.Forms.DialogResult.None
+            ' Set only once the input is valid, so that a refused OK leaves the dialog open.
+            Me.DialogResult = Windows.Forms.DialogResult.OK
         End If
     End Sub
 

@@ -171,14 +171,23 @@ Public Class JobTests
     <Fact>
     Public Sub ReportDialogRefusesAnEmptySaveFileAndStaysOpen()
         Dim stayedOpen As Boolean
+        Dim afterRefusal As New Windows.Forms.Timer With {.Interval = 200}
         h.Answer(Of frmFSReport)(Sub(dialog)
                                      dialog.txtSaveToFile.Text = ""
                                      dialog.btnOK.PerformClick()
-                                     stayedOpen = dialog.Visible
-                                     dialog.btnCancel.PerformClick()
+                                     ' The next try waits until the dialog's message loop has run.
+                                     AddHandler afterRefusal.Tick, Sub()
+                                                                       afterRefusal.Stop()
+                                                                       stayedOpen = dialog.Visible
+                                                                       dialog.txtSaveToFile.Text = h.ReportFile
+                                                                       dialog.btnOK.PerformClick()
+                                                                   End Sub
+                                     afterRefusal.Start()
                                  End Sub)
-        Assert.Equal(Windows.Forms.DialogResult.Cancel, New frmFSReport().ShowDialog())
+        Dim result = New frmFSReport().ShowDialog()
+        afterRefusal.Dispose()
         Assert.True(stayedOpen)
+        Assert.Equal(Windows.Forms.DialogResult.OK, result)
         Assert.Equal({"You must specify a file to which to save the report."}, h.Messages)
     End Sub
 
