@@ -166,6 +166,10 @@ Public Class JobTests
         Assert.Equal(h.Folder, Logs.LogDir)
         Assert.Equal("3", Harness.Settings.DebugLevel)
         Assert.Equal(3, Logs.DEBUG_LEVEL)
+        ' What was saved keeps the defaults of the settings that nobody changed.
+        Harness.Settings.Reload()
+        Assert.Equal({"Field Label:", "FIELD_CODE", "FIELD_HELP_TEXT"},
+                     {Harness.Settings.DefTruncateCol1, Harness.Settings.DefReportHeadingCol1, Harness.Settings.DefReportHeadingCol2})
     End Sub
 
     <Fact>
