@@ -37,9 +37,9 @@ Public Class AuthoritAuthentication
 
         Dim RunningTime As TimeSpan = DateTime.Now - _RunningTimer
 
-        If RunningTime.Minutes > ReAuthenticateTime Then
+        If Int(RunningTime.TotalMinutes) > ReAuthenticateTime Then
 
-            Logs.WriteLogDebug(1, "Refreshing token after (min): " & RunningTime.Minutes)
+            Logs.WriteLogDebug(1, "Refreshing token after (min): " & Int(RunningTime.TotalMinutes))
             Try
                 _authentication.RefreshToken()
                 _RunningTimer = DateTime.Now

@@ -86,7 +86,7 @@ Public Module Logs
         ' No leading newline is added when the existing text is empty.
         If strLogText <> "" Then strLogText += vbNewLine
         AppendLog = strLogText + Now + ": " + strAppendText
-        ProgressForm.txtLog.AppendText(FullLogFileName(strLogFileName) & vbNewLine)
+        ProgressForm.txtLog.AppendText(strAppendText & vbNewLine)
     End Function
 
     Public Sub WriteLogNoScrenNoTime(strText As String)

@@ -20,9 +20,9 @@ Module VariablesAndVariants
             LibraryVariables.Add(var.VariableId, var)
             LibraryVariablesList.Add(var.VariableId, var.Name)
 
-            ' Variables that are not variants also go into the third dictionary, while variants
-            ' appear only in the first two.
-            If var.VariableType <> VariableType.Variant Then
+            ' Variables that are not file objects also go into the third dictionary, while file
+            ' objects appear only in the first two.
+            If var.VariableType <> VariableType.FileObject Then
                 LibraryVariablesExlFileObjectsList.Add(var.VariableId, var.Name)
             End If
 

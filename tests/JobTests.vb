@@ -40,6 +40,7 @@ Public Class JobTests
         Dim variables = h.Login().GetServiceInstance(Of Services.Variable)()
         VariablesAndVariants.GetLibraryVariantVariables(variables, plugin.LibraryVariants, plugin.LibraryVariantsList, plugin.LibraryVariantsExlFileObjectsList)
         Assert.Equal({"SYS_LOCALE", "Customer"}, plugin.LibraryVariantsList.Values)
+        Assert.Equal({"SYS_LOCALE", "Customer"}, plugin.LibraryVariantsExlFileObjectsList.Values)
     End Sub
 
     <Fact>

@@ -49,6 +49,7 @@ Namespace Global.AuthorIT.API.Dto
     Public Enum VariableType
         Text
         [Variant]
+        FileObject
     End Enum
 
     Public Enum HelpLinkType
