@@ -138,12 +138,12 @@ Module General
     ''' the loop returns only when it finds a match.
     ''' </summary>
     Public Function CheckAuthorItVersion() As Boolean
-        Dim MyRoomMod As ProcessModule
+        Dim LoadedModule As ProcessModule
 
         CheckAuthorItVersion = False
 
-        For Each MyRoomMod In Process.GetCurrentProcess().Modules
-            Dim strModuleName As String = MyRoomMod.FileName
+        For Each LoadedModule In Process.GetCurrentProcess().Modules
+            Dim strModuleName As String = LoadedModule.FileName
 
             ' This is a substring test on the module's full path.
             If InStr(strModuleName, "Authorit.exe") Then

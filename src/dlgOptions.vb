@@ -12,7 +12,7 @@ Public Class dlgOptions
         Me.Close()
     End Sub
 
-    Private Sub Dialog1_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub dlgOptions_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Me.Text = sysvars.APP_NAME & " - Options"
         txtDebugLevel.Text = My.Settings.DebugLevel
         chkClearLog.Checked = My.Settings.ClearLogFile

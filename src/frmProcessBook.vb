@@ -129,7 +129,7 @@ Public Class frmProcessBook
         ValidateForm = True
     End Function
 
-    Private Sub frmStylesReplace_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub frmProcessBook_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
         cmbPublishingProfile.DataSource = New BindingSource(PublishingProfiles, Nothing)
         cmbPublishingProfile.ValueMember = "Key"

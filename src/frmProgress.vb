@@ -16,7 +16,7 @@ Public Class frmProgress
     ''' Opens the log file with its associated program, using the same path that
     ''' LogPluginInformation reports.
     ''' </summary>
-    Private Sub Button_OpenLofFile(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnOpenLogFile.Click
+    Private Sub btnOpenLogFile_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnOpenLogFile.Click
         Call LaunchHelp(FullLogFileName(strLogFileName), "The log file is in the following location:")
     End Sub
 
