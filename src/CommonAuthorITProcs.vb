@@ -9,13 +9,8 @@ Module CommonAuthorITProcs
     Public Function GetNumberOfUsers(ByRef applicationContext As ApplicationContext) As Integer
         ' get total users in library
         Dim userAccountService = applicationContext.GetServiceInstance(Of AuthorIT.API.Services.UserAccount)
-        Dim lstUsers = New List(Of AuthorIT.API.Dto.UserAccount)
 
-        lstUsers = userAccountService.GetUsers
-
-        Dim TotalUsers As Integer = lstUsers.Count
-
-        Return TotalUsers
+        Return userAccountService.GetUsers.Count
     End Function
 
     Public Function GetNumberOfActiveUsers(ByRef applicationContext As ApplicationContext) As Integer
@@ -66,9 +61,7 @@ Module CommonAuthorITProcs
     Public Function GetLibraryName(ByRef applicationContext As ApplicationContext) As String
         Dim libraryInfo As AuthorIT.API.Services.Library = applicationContext.GetServiceInstance(Of AuthorIT.API.Services.Library)()
 
-        Dim LibraryName As String = libraryInfo.GetInformation().Name
-
-        Return LibraryName
+        Return libraryInfo.GetInformation().Name
     End Function
 
     Public Function GetLicenceFolder(ByRef applicationContext As ApplicationContext) As String

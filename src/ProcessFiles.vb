@@ -25,11 +25,8 @@ Module ProcessFiles
     End Sub
 
     Sub SaveXMLFile(ByVal oDoc As Xml.XmlDocument, ByVal strOutputFile As String)
-        Dim strOutputXMLfile As String
-
-        strOutputXMLfile = strOutputFile
         Logs.WriteLog("Outputting XML file...")
-        oDoc.Save(strOutputXMLfile)
+        oDoc.Save(strOutputFile)
         Logs.WriteLog("Output complete.")
     End Sub
 

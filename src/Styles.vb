@@ -17,7 +17,6 @@ Module Styles
             ' string.
             If RemoveStyle = True Then ReplaceStyle = ""
 
-            Dim strOutputXML As String
             WriteLogDebug(3, "Inside Styles.ReplaceStyles()")
             WriteLogDebug(3, "Style Type: " + StyleType)
             WriteLogDebug(3, "Input XML: " + strInputTopicText)
@@ -60,7 +59,7 @@ Module Styles
 
                 counter = 1
                 For Each TextNode In TextNodeList
-                    WriteLogDebug(12, "    TextNode.InnerText.ToString: " + TextNode.InnerText.ToString)
+                    WriteLogDebug(12, "    TextNode.InnerText.ToString: " + TextNode.InnerText)
 
                     'Find matching text
                     Dim FoundMatch As Boolean
@@ -71,13 +70,13 @@ Module Styles
                             If MatchCase = True Then
                                 ' InnerText includes the text of nested elements. Binary compares
                                 ' case-sensitively; Text compares without case.
-                                If StrComp(TextNode.InnerText.ToString, FindText, CompareMethod.Binary) = 0 Then
+                                If StrComp(TextNode.InnerText, FindText, CompareMethod.Binary) = 0 Then
                                     FoundMatch = True
                                 Else
                                     FoundMatch = False
                                 End If
                             Else
-                                If StrComp(TextNode.InnerText.ToString, FindText, CompareMethod.Text) = 0 Then
+                                If StrComp(TextNode.InnerText, FindText, CompareMethod.Text) = 0 Then
                                     FoundMatch = True
                                 Else
                                     FoundMatch = False
@@ -87,13 +86,13 @@ Module Styles
                             If MatchCase = True Then
                                 ' A partial match only needs FindText to occur somewhere in the
                                 ' node text.
-                                If InStr(TextNode.InnerText.ToString, FindText, CompareMethod.Binary) > 0 Then
+                                If InStr(TextNode.InnerText, FindText, CompareMethod.Binary) > 0 Then
                                     FoundMatch = True
                                 Else
                                     FoundMatch = False
                                 End If
                             Else
-                                If InStr(TextNode.InnerText.ToString, FindText, CompareMethod.Text) > 0 Then
+                                If InStr(TextNode.InnerText, FindText, CompareMethod.Text) > 0 Then
                                     FoundMatch = True
                                 Else
                                     FoundMatch = False

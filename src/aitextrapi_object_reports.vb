@@ -348,8 +348,7 @@ Public Class aitextrapi_object_reports
                 ' ends the whole run and nothing is copied.
                 Result = Result & StateDescriptions.Item(ObjectBrief.ReleaseStateId) & vbTab
 
-                Dim ObjectVariableAssignments As New List(Of AuthorIT.API.Dto.VariableAssignment)
-                ObjectVariableAssignments = VariableService.GetAssignments(ObjectBrief.ObjectId)
+                Dim ObjectVariableAssignments As List(Of AuthorIT.API.Dto.VariableAssignment) = VariableService.GetAssignments(ObjectBrief.ObjectId)
 
                 ' Data columns must follow the header order built below. The variant parent column
                 ' appears only for a variant-enabled library. Then there is one column per key of
@@ -488,10 +487,9 @@ Public Class aitextrapi_object_reports
 
             'Get the root-level objects that were right-clicked in the TOC
             Dim TopicService = ctx.GetServiceInstance(Of AuthorIT.API.Services.Topic)()
-            Dim TopicObj As New AuthorIT.API.Dto.Topic
 
             Dim BookService = ctx.GetServiceInstance(Of AuthorIT.API.Services.Book)()
-            Dim BookObj As New AuthorIT.API.Dto.Book
+            Dim BookObj As AuthorIT.API.Dto.Book
 
             Dim Briefs As IList(Of AuthorIT.API.Dto.ObjectBrief)
 
@@ -629,44 +627,27 @@ Public Class aitextrapi_object_reports
                 End If
 
                 'Write Headings
-                Dim OutputString As String
                 ' These 13 headings, plus the three optional text headings, must match the order
                 ' of the AppendCSV calls in GetTopicConfiguration.
-                OutputString = "Object Code"
-                AppendCSV(OutputString)
-                OutputString = "Release State"
-                AppendCSV(OutputString)
-                OutputString = "Is Variant?"
-                AppendCSV(OutputString)
-                OutputString = "Is Embedded?"
-                AppendCSV(OutputString)
-                OutputString = "Is Popup Link?"
-                AppendCSV(OutputString)
-                OutputString = "Desc/Heading Differences?"
-                AppendCSV(OutputString)
-                OutputString = "Description"
-                AppendCSV(OutputString)
-                OutputString = "Print Heading"
-                AppendCSV(OutputString)
-                OutputString = "Help Heading"
-                AppendCSV(OutputString)
-                OutputString = "Web Heading"
-                AppendCSV(OutputString)
-                OutputString = "Based On Template (Template ID)"
-                AppendCSV(OutputString)
-                OutputString = "Print Heading Style"
-                AppendCSV(OutputString)
-                OutputString = "Help Heading Style"
-                AppendCSV(OutputString)
+                AppendCSV("Object Code")
+                AppendCSV("Release State")
+                AppendCSV("Is Variant?")
+                AppendCSV("Is Embedded?")
+                AppendCSV("Is Popup Link?")
+                AppendCSV("Desc/Heading Differences?")
+                AppendCSV("Description")
+                AppendCSV("Print Heading")
+                AppendCSV("Help Heading")
+                AppendCSV("Web Heading")
+                AppendCSV("Based On Template (Template ID)")
+                AppendCSV("Print Heading Style")
+                AppendCSV("Help Heading Style")
 
                 'Text
                 If ProcessBookOptionsWorking.IncludeTopicText = True Then
-                    OutputString = "Text 1"
-                    AppendCSV(OutputString)
-                    OutputString = "Text 2"
-                    AppendCSV(OutputString)
-                    OutputString = "Text 3"
-                    AppendCSV(OutputString)
+                    AppendCSV("Text 1")
+                    AppendCSV("Text 2")
+                    AppendCSV("Text 3")
                 End If
 
                 WriteLineToCSVFile()
@@ -1100,17 +1081,11 @@ Public Class aitextrapi_object_reports
                 Logs.WriteLogDebug(1, "Processing " & ListTopics.Count & " topics...")
 
                 'Write Headings
-                Dim OutputString As String
-                OutputString = "Topic"
-                AppendCSV(OutputString)
-                OutputString = "Reference Text"
-                AppendCSV(OutputString)
-                OutputString = "Hyperlink ID"
-                AppendCSV(OutputString)
-                OutputString = "Hyperlink"
-                AppendCSV(OutputString)
-                OutputString = "Status"
-                AppendCSV(OutputString)
+                AppendCSV("Topic")
+                AppendCSV("Reference Text")
+                AppendCSV("Hyperlink ID")
+                AppendCSV("Hyperlink")
+                AppendCSV("Status")
 
                 WriteLineToCSVFile()
 
@@ -1119,8 +1094,7 @@ Public Class aitextrapi_object_reports
                     ' rows.
                     If (PrimaryObject.ObjectType = AuthorIT.API.Dto.ObjectType.Topic) Then
                         Logs.WriteLogDebug(1, "    Processing Topic: " + PrimaryObject.ObjectId.ToString + " - " + PrimaryObject.Description)
-                        Dim TopicObj As AuthorIT.API.Dto.Topic = New AuthorIT.API.Dto.Topic
-                        TopicObj = TopicService.Get(PrimaryObject.ObjectId)
+                        Dim TopicObj As AuthorIT.API.Dto.Topic = TopicService.Get(PrimaryObject.ObjectId)
                         Dim TopicText As String = ""
                         Dim LinkID As String
                         Dim LinkURL As String = ""
@@ -1327,7 +1301,7 @@ Public Class aitextrapi_object_reports
             Dim TopicEmbeddedTopics As New List(Of Integer)
 
             'Get Published Topic XML
-            Dim PubliushedTopicObject As New AuthorIT.API.Dto.Topic
+            Dim PubliushedTopicObject As AuthorIT.API.Dto.Topic
             ' The topic is fetched again by ID, and all report columns below come from this copy.
             PubliushedTopicObject = topicService.Get(thisTopic.ObjectId)
             Logs.WriteLogDebug(10, "    Topic: " & PubliushedTopicObject.Description & " (" & PubliushedTopicObject.ObjectId & ")")
@@ -1455,8 +1429,7 @@ Public Class aitextrapi_object_reports
                     Logs.WriteLogDebug(3, "    Related: " & RelatedObject.ObjectId & " - " & RelatedObject.Description & " - " & RelatedObject.ObjectType.ToString)
                     If RelatedObject.VariantParentId = PubliushedTopicObject.ObjectId Then
                         Logs.WriteLogDebug(3, "       VARIANT!")
-                        Dim TopicVariant As New AuthorIT.API.Dto.Topic
-                        TopicVariant = topicService.Get(RelatedObject.ObjectId)
+                        Dim TopicVariant As AuthorIT.API.Dto.Topic = topicService.Get(RelatedObject.ObjectId)
                         ' The nested result is not checked. A failing variant shows its own
                         ' message but does not make this call return False.
                         GetTopicConfiguration(ProcessBookOptions, TopicVariant, True, False, False, objectService, topicService, hyperlinkService, PublishingFormat, OutputAll)
@@ -1536,7 +1509,7 @@ Public Class aitextrapi_object_reports
     ''' </summary>
     Private Function ProcessBookTOC(ProcessBookOptions As ProcessBook, TOC As IList(Of AuthorIT.API.Dto.BookTocEntry), objectService As AuthorIT.API.Services.ObjectCommon, bookService As AuthorIT.API.Services.Book, topicService As AuthorIT.API.Services.Topic, ByRef hyperlinkService As AuthorIT.API.Services.Hyperlink, ByVal RootBook As Boolean, ByVal TotalObjectCount As Long, ByRef ObjectCount As Long) As Boolean
 
-        Dim PublisedTopic As New AuthorIT.API.Dto.Topic
+        Dim PublisedTopic As AuthorIT.API.Dto.Topic
         ProcessBookTOC = True
 
         Try
@@ -1843,7 +1816,7 @@ Public Class aitextrapi_object_reports
 
             'Get the root-level objects that were right-clicked in the TOC
             Dim TopicService = ctx.GetServiceInstance(Of AuthorIT.API.Services.Topic)()
-            Dim TopicObj As New AuthorIT.API.Dto.Topic
+            Dim TopicObj As AuthorIT.API.Dto.Topic
 
             'Get list of objects from selection
             Dim Briefs As IList(Of AuthorIT.API.Dto.ObjectBrief)

@@ -15,25 +15,12 @@ Public Class frmProcessBook
 
     Private Sub btnOK_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnOK.Click
         Dim strFindStyleType As String
-        Dim blnExactMatch As Boolean
-        Dim blnMatchCase As Boolean
-        Dim blnMatchStyles As Boolean
-        Dim blnCreateNewBook As Boolean
-        Dim blnIncludeHeadingStyles As Boolean
-        Dim blnIncludeVariants As Boolean
-        Dim blnIncludeTopicText As Boolean
 
         If ValidateForm() Then
 
             'Save user session settings
             My.Settings.DefPublishingProfile = cmbPublishingProfile.SelectedValue
             My.Settings.DefSaveToFile = txtSaveToFile.Text
-
-            If chkMatchStyles.Checked Then
-                blnMatchStyles = True
-            Else
-                blnMatchStyles = False
-            End If
 
             ' Any state other than paragraph is saved as "CHAR", matching the test in Load.
             If rdoParagraph.Checked = True Then
@@ -42,54 +29,18 @@ Public Class frmProcessBook
                 strFindStyleType = "CHAR"
             End If
 
-            If chkExactMatch.Checked Then
-                blnExactMatch = True
-            Else
-                blnExactMatch = False
-            End If
-
-            If chkMatchCase.Checked Then
-                blnMatchCase = True
-            Else
-                blnMatchCase = False
-            End If
-
-            If chkCreateNewBook.Checked Then
-                blnCreateNewBook = True
-            Else
-                blnCreateNewBook = False
-            End If
-
-            If chkIncludeHeadingStyles.Checked Then
-                blnIncludeHeadingStyles = True
-            Else
-                blnIncludeHeadingStyles = False
-            End If
-
-            If chkIncludeVariants.Checked Then
-                blnIncludeVariants = True
-            Else
-                blnIncludeVariants = False
-            End If
-
-            If chkIncludeTopicText.Checked Then
-                blnIncludeTopicText = True
-            Else
-                blnIncludeTopicText = False
-            End If
-
             My.Settings.DefStyleType = strFindStyleType
             ' Stores the integer key from whichever list is bound, paragraph or character. It only
             ' makes sense together with DefStyleType, which Load restores first.
             My.Settings.DefFindStyle = cmbFindStyle.SelectedValue
             My.Settings.DefFindText = txtFindText.Text
-            My.Settings.DefExactMatch = blnExactMatch
-            My.Settings.DefMatchCase = blnMatchCase
-            My.Settings.DefMatchStyles = blnMatchStyles
-            My.Settings.DefCreateNewBook = blnCreateNewBook
-            My.Settings.DefIncludeHeadingStyles = blnIncludeHeadingStyles
-            My.Settings.DefIncludeVariantTopics = blnIncludeVariants
-            My.Settings.DefIncludeTopicText = blnIncludeTopicText
+            My.Settings.DefExactMatch = chkExactMatch.Checked
+            My.Settings.DefMatchCase = chkMatchCase.Checked
+            My.Settings.DefMatchStyles = chkMatchStyles.Checked
+            My.Settings.DefCreateNewBook = chkCreateNewBook.Checked
+            My.Settings.DefIncludeHeadingStyles = chkIncludeHeadingStyles.Checked
+            My.Settings.DefIncludeVariantTopics = chkIncludeVariants.Checked
+            My.Settings.DefIncludeTopicText = chkIncludeTopicText.Checked
 
             ' Without Save the choices last only for the current process.
             My.Settings.Save()
