@@ -41,7 +41,7 @@ Public Module Logs
         If DebugLevel <= DEBUG_LEVEL Then
             WriteLog(strText)
         ElseIf DEBUG_LEVEL = 0 And DebugLevel = 1 Then
-            'AW-4719 - add existing errors and warnings to the count
+            'Add existing errors and warnings to the count
             IncrementCounters(strText)
             'add to log only no file
             ProgressForm.txtLog.AppendText(Now.ToShortTimeString + vbTab + strText + vbNewLine)
@@ -53,7 +53,7 @@ Public Module Logs
             WriteLog(strText)
             WriteLog(ex.StackTrace) ' Log complete stack trace
         ElseIf DEBUG_LEVEL = 0 And DebugLevel = 1 Then
-            'AW-4719 - add existing errors and warnings to the count
+            'Add existing errors and warnings to the count
             IncrementCounters(strText)
             'add to log only no file
             ProgressForm.txtLog.AppendText(Now.ToShortTimeString + vbTab + strText + vbNewLine)
@@ -62,7 +62,7 @@ Public Module Logs
     Public Sub WriteLog(strText As String)
         ' This appends to the file and creates the file if it is missing.
         My.Computer.FileSystem.WriteAllText(FullLogFileName(strLogFileName), Now + ": " + strText + vbNewLine, True)
-        'AW-4719 - add existing errors and warnings to the count
+        'Add existing errors and warnings to the count
         IncrementCounters(strText)
         If ProgressForm IsNot Nothing Then
             ProgressForm.txtLog.AppendText(Now.ToShortTimeString + vbTab + strText + vbNewLine)
@@ -71,14 +71,14 @@ Public Module Logs
 
     Public Sub WriteLogNoTime(strText As String)
         My.Computer.FileSystem.WriteAllText(FullLogFileName(strLogFileName), strText + vbNewLine, True)
-        'AW-4719 - add existing errors and warnings to the count
+        'Add existing errors and warnings to the count
         IncrementCounters(strText)
         ProgressForm.txtLog.AppendText(strText + vbNewLine)
     End Sub
 
     Public Sub WriteLogNoScreen(strText As String)
         My.Computer.FileSystem.WriteAllText(FullLogFileName(strLogFileName), Now + " " + strText + vbNewLine, True)
-        'AW-4719 - add existing errors and warnings to the count
+        'Add existing errors and warnings to the count
         IncrementCounters(strText)
     End Sub
 
@@ -91,7 +91,7 @@ Public Module Logs
 
     Public Sub WriteLogNoScrenNoTime(strText As String)
         My.Computer.FileSystem.WriteAllText(FullLogFileName(strLogFileName), strText + vbNewLine, True)
-        'AW-4719 - add existing errors and warnings to the count
+        'Add existing errors and warnings to the count
         IncrementCounters(strText)
     End Sub
 

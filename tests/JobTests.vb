@@ -4,7 +4,8 @@ Imports aitextrapi_object_reports
 Imports Xunit
 
 ''' <summary>
-''' One test a job of shared/jobs.md, run as domain BRAVAREL (the README's test command sets it).
+''' One test for each thing the plug-in does (its entries, reports, dialogs and log), run as domain
+''' BRAVAREL (the README's test command sets it).
 ''' Each report runs through its registered entry up to the licence check, which refuses; then the
 ''' test goes on behind the check, calling the plug-in's public members in the order the report does.
 ''' </summary>

@@ -3,7 +3,7 @@ Imports AuthorIT.Extensibility
 Imports aitextrapi_object_reports
 Imports Xunit
 
-''' <summary>The rules, branches and error paths that the jobs rest on.</summary>
+''' <summary>The rules, branches and error paths that the reports rest on.</summary>
 Public Class RuleTests
     Implements IDisposable
 
